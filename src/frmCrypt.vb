@@ -149,7 +149,7 @@ Public Class frmCrypt
             Dim test As Microsoft.Win32.RegistryKey = _
         Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\RenviTix\CryptAFile", True)
 
-            If Not test Is Nothing Then
+            If Not test Is Nothing AndAlso Not test.GetValue("Application") Is Nothing Then
                 Dim uses As Byte() = test.GetValue("Application", 0)
 
                 If uses(0) = 0 Then
