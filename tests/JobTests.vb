@@ -41,10 +41,11 @@ Public Class JobTests
         End Using
     End Function
 
-    Private Function Encrypt(key As String, data() As Byte) As String
+    ' Encrypts Sample() through Go under "secret key", and returns the .crp file.
+    Private Function Encrypt() As String
         Dim plain = Path.Combine(Folder, "plain.bin"), crypt = Path.Combine(Folder, "plain.crp")
-        File.WriteAllBytes(plain, data)
-        Find("txt1").Text = key
+        File.WriteAllBytes(plain, Sample())
+        Find("txt1").Text = "secret key"
         Assert.Equal({"Open the file to be encrypted", "Save the encrypted file", "Save"}, Press(Find("btnGo"), plain, crypt, "OK"))
         Return crypt
     End Function
@@ -80,7 +81,7 @@ Public Class JobTests
 
     <Fact> Sub Encrypt_writes_TripleDES_under_the_key_made_from_SHA1()
         Answer(AddressOf Form.Show, "No")
-        Dim crypt = Encrypt("secret key", Sample())
+        Dim crypt = Encrypt()
         Assert.Equal("1 processed", Find("lblTally").Text)
         ' the key and IV as the program makes them, so that files encrypted before still decrypt
         Dim key = New Security.Cryptography.SHA1Managed().ComputeHash(Text.Encoding.ASCII.GetBytes("secret key"))
@@ -95,7 +96,7 @@ Public Class JobTests
 
     <Fact> Sub Decrypt_gives_back_the_file_and_a_wrong_key_only_shows_the_error()
         Answer(AddressOf Form.Show, "No")
-        Dim crypt = Encrypt("secret key", Sample()), back = Path.Combine(Folder, "back.bin")
+        Dim crypt = Encrypt(), back = Path.Combine(Folder, "back.bin")
         Find("radioDecrypt").Checked = True
         Assert.Equal(3, Press(Find("mnuGo"), crypt, back, "OK").Count)
         Assert.Equal(Sample(), File.ReadAllBytes(back))
