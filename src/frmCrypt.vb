@@ -66,13 +66,13 @@ Public Class frmCrypt
             Try
                 OpenFileDialog1.Title = "Open the file to be encrypted"
                 OpenFileDialog1.Filter = "All files|*.*"
-                OpenFileDialog1.ShowDialog()
+                If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 ClearFileName = OpenFileDialog1.FileName
 
                 SaveFileDialog1.Title = "Save the encrypted file"
                 SaveFileDialog1.DefaultExt = ".crp"
                 SaveFileDialog1.Filter = "Crypto files|*.crp|All files|*.*"
-                SaveFileDialog1.ShowDialog()
+                If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 CryptFileName = SaveFileDialog1.FileName
 
                 EncryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesThirdIV)
@@ -88,12 +88,12 @@ Public Class frmCrypt
                 OpenFileDialog1.Title = "Open the file to be decrypted"
                 OpenFileDialog1.DefaultExt = ".crp"
                 OpenFileDialog1.Filter = "Crypto files|*.crp|All files|*.*"
-                OpenFileDialog1.ShowDialog()
+                If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 ClearFileName = OpenFileDialog1.FileName
 
                 SaveFileDialog1.Title = "Save the plain text file"
                 SaveFileDialog1.Filter = "All files|*.*"
-                SaveFileDialog1.ShowDialog()
+                If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 CryptFileName = SaveFileDialog1.FileName
 
                 DecryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesThirdIV)
@@ -241,8 +241,14 @@ Public Class frmCrypt
             rdlen = rdlen + len
         End While
 
-        encStream.Close()
         fin.Close()
+        Try
+            encStream.Close()
+        Catch
+            fout.Close()
+            System.IO.File.Delete(outName)
+            Throw
+        End Try
 
     End Sub
 
@@ -287,7 +293,7 @@ Public Class frmCrypt
     End Sub
 
     Private Sub txt1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt1.MouseEnter
-        txt1.Text = ""
+        If txt1.ForeColor = Color.Red Then txt1.Text = ""
         If HideKey Then txt1.PasswordChar = "*"c
         txt1.ForeColor = Color.Black
         txt1.Focus()

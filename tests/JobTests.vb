@@ -83,6 +83,10 @@ Public Class JobTests
         Answer(AddressOf Form.Show, "No")
         Dim crypt = Encrypt()
         Assert.Equal("1 processed", Find("lblTally").Text)
+        ' a cancelled save leaves the earlier file as it was
+        Find("txt1").Text = "another key"
+        Assert.Equal({"Open the file to be encrypted", "Save the encrypted file"}, Press(Find("btnGo"), Path.Combine(Folder, "plain.bin"), "Cancel"))
+        Assert.Equal("1 processed", Find("lblTally").Text)
         ' the key and IV as the program makes them, so that files encrypted before still decrypt
         Dim key = New Security.Cryptography.SHA1Managed().ComputeHash(Text.Encoding.ASCII.GetBytes("secret key"))
         ReDim Preserve key(23)
