@@ -2,10 +2,16 @@
 Public Class JobTests
     Implements IDisposable
 
-    ' one folder for all: the file dialogs go back to the last one they saw
     Private Shared ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "CryptAFile.Tests")).FullName
     Private ReadOnly Form As New frmCrypt ' reads its icon from the form's resources
     Private Const UsesKey = "Software\RenviTix\CryptAFile"
+
+    ' The file dialogs open in the tests' folder, not in the last one a user saw: Mono's dialog can hang when
+    ' it is answered while it still makes thumbnails of the pictures there.
+    Sub New()
+        Find("OpenFileDialog1").InitialDirectory = Folder
+        Find("SaveFileDialog1").InitialDirectory = Folder
+    End Sub
 
     Private Function Find(name As String) As Object
         Return Answers.Member(Form, name)
