@@ -23,11 +23,11 @@ Public Class frmCrypt
 
     Private Sub btnGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGo.Click, mnuGo.Click
         Dim TripleDesKey(23) As Byte
-        Dim TripleDesThirdIV(23) As Byte
+        Dim TripleDesIV(23) As Byte
         Dim KeyString As String = "PLACEHOLDER_KEY_24_CHARS"
 
         TripleDesKey = System.Text.ASCIIEncoding.ASCII.GetBytes(KeyString)
-        TripleDesThirdIV = TripleDesKey
+        TripleDesIV = TripleDesKey
 
         If txt1.Text.Length < 6 Then
             MsgBox("Key must be six or more characters", MsgBoxStyle.Exclamation, "Crypto Key")
@@ -38,26 +38,26 @@ Public Class frmCrypt
         Key = txt1.Text
 
 
-        Dim TestKey(0 To Key.Length) As Byte
-        Dim TestHash() As Byte
+        Dim KeyBytes(0 To Key.Length) As Byte
+        Dim KeyHash() As Byte
 
 
 
         Dim SHAm As New System.Security.Cryptography.SHA1Managed()
-        TestKey = System.Text.ASCIIEncoding.ASCII.GetBytes(Key)
-        TestHash = SHAm.ComputeHash(TestKey)
-        ReDim Preserve TestHash(23)
+        KeyBytes = System.Text.ASCIIEncoding.ASCII.GetBytes(Key)
+        KeyHash = SHAm.ComputeHash(KeyBytes)
+        ReDim Preserve KeyHash(23)
 
 
-        TripleDesKey = TestHash
-        TripleDesThirdIV = TestHash
+        TripleDesKey = KeyHash
+        TripleDesIV = KeyHash
 
 
         'minimal IV protection
 
         Dim j As Integer
         For j = 0 To 22
-            TripleDesThirdIV(j) = TripleDesThirdIV(j + 1) Xor TripleDesThirdIV(j)
+            TripleDesIV(j) = TripleDesIV(j + 1) Xor TripleDesIV(j)
         Next
 
         btnQuit.Enabled = False
@@ -75,7 +75,7 @@ Public Class frmCrypt
                 If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 CryptFileName = SaveFileDialog1.FileName
 
-                EncryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesThirdIV)
+                EncryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesIV)
                 'tally is purely for my monitoring of what users are doing
                 Tally = Tally + 1
             Catch ex1 As Exception
@@ -96,7 +96,7 @@ Public Class frmCrypt
                 If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Try
                 CryptFileName = SaveFileDialog1.FileName
 
-                DecryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesThirdIV)
+                DecryptData(ClearFileName, CryptFileName, TripleDesKey, TripleDesIV)
                 'tally is purely for my monitoring of what users are doing
                 Tally = Tally + 1
             Catch ex1 As Exception
@@ -253,7 +253,7 @@ Public Class frmCrypt
     End Sub
 
 
-    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp1.Click
+    Private Sub mnuHelp1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp1.Click
         Dim theHelp As String
         theHelp = HelpProvider1.HelpNamespace
         System.Windows.Forms.Help.ShowHelp(Me, theHelp)
