@@ -105,7 +105,7 @@ Public Class frmCrypt
 
         End If
 
-        lblTally.Text = CStr(Tally) & " processed"
+        lblTally.Text = Tally & " processed"
         btnQuit.Enabled = True
 
     End Sub
@@ -254,9 +254,7 @@ Public Class frmCrypt
 
 
     Private Sub mnuHelp1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp1.Click
-        Dim theHelp As String
-        theHelp = HelpProvider1.HelpNamespace
-        System.Windows.Forms.Help.ShowHelp(Me, theHelp)
+        System.Windows.Forms.Help.ShowHelp(Me, HelpProvider1.HelpNamespace)
     End Sub
 
     Sub decrypt(ByVal Encrypted As String, ByVal Key As String, ByRef Clear As String)
